@@ -34,16 +34,16 @@ Public Class MRD_chartinlist_Printpreview
         End If
     End Sub
     Private Sub loadChartinlist()
-        Dim path As String = ""
+        Dim html As String = ""
         Dim gen As New GenFunction
         Try
-            Dim path1 As String = Server.MapPath("~") + "\html\"
-            Dim SelectedTemplate As New FileInfo(path1 + "chartinlist.htm")
-            Dim str As StreamReader = SelectedTemplate.OpenText()
+            Dim templateFolder As String = Server.MapPath("~") + "\html\"
+            Dim SelectedTemplate As New FileInfo(templateFolder + "chartinlist.htm")
+            Dim reader As StreamReader = SelectedTemplate.OpenText()
             ' The template is decoded before the placeholders are filled, so the row values, which
             ' are HtmlEncoded later, are not decoded again.
-            path = Server.HtmlDecode(str.ReadToEnd())
-            str.Close()
+            html = Server.HtmlDecode(reader.ReadToEnd())
+            reader.Close()
             Dim fromDate As Date
             gen.ConvertToDate(Request("Fromdate"), fromDate, "dd/MM/yyyy")
             Dim ToDate As Date
@@ -65,10 +65,10 @@ Public Class MRD_chartinlist_Printpreview
             ' When no rows come back, the date placeholders and hospital details are left as they
             ' are, and [Details] is still replaced below with an empty string.
             If dt.Rows.Count > 0 Then
-                path = path.Replace("[StartDate]", fromDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
-                path = path.Replace("[EndDate]", ToDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
+                html = html.Replace("[StartDate]", fromDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
+                html = html.Replace("[EndDate]", ToDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
 
-                gen.HospitalInformation(path, "")
+                gen.HospitalInformation(html, "")
 
                 sb.AppendLine("<table class='TableData' style='width:100%;border: 1px solid gray;overflow:scroll;'>")
                 sb.AppendLine("<tr style='border-bottom: 1px solid gray;'>")
@@ -111,8 +111,8 @@ Public Class MRD_chartinlist_Printpreview
             End If
             Dim stringWrite As StringWriter = New StringWriter()
             Dim htmlWrite As HtmlTextWriter = New HtmlTextWriter(stringWrite)
-            path = path.Replace("[Details]", sb.ToString)
-            PrintAreaDiv.InnerHtml = path
+            html = html.Replace("[Details]", sb.ToString)
+            PrintAreaDiv.InnerHtml = html
         Catch ex As Exception
             Dim gen1 As New GenFunction
             gen1.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
