@@ -53,14 +53,14 @@ Public Class MRD_chartinlist_Printpreview
             Dim sb As New StringBuilder
             Dim j As Integer = 0
 
-            Dim obj1 As New MRDSettingsDto
-            Dim DoclistBll As New MRDSettingsBLL
+            Dim settings As MRDSettingsDto
+            Dim settingsBll As New MRDSettingsBLL
 
-            obj1 = DoclistBll.GetMRDSettngs()
+            settings = settingsBll.GetMRDSettngs()
 
             ' Request("visittype") is Nothing when the query string lacks it, so ToString throws
             ' and the Catch below takes over.
-            dt = Bll.GetPendingChartinList(fromDate, ToDate, Session("HoCode"), obj1.ChartListCount, Request("visittype").ToString)
+            dt = Bll.GetPendingChartinList(fromDate, ToDate, Session("HoCode"), settings.ChartListCount, Request("visittype").ToString)
 
             ' When no rows come back, the date placeholders and hospital details are left as they
             ' are, and [Details] is still replaced below with an empty string.
@@ -76,7 +76,7 @@ Public Class MRD_chartinlist_Printpreview
                 sb.AppendLine("<th class='TableHead' align='left' style='width:auto; font-weight:bold;'>Chart Out Date</th>")
                 sb.AppendLine("<th class='TableHead' align='left' style='font-weight:bold;' >Type</th>")
                 sb.AppendLine("<th class='TableHead' align='left' style='font-weight:bold;' >PatientID</th>")
-                If obj1.MrdNoRights = True Then
+                If settings.MrdNoRights = True Then
                     sb.AppendLine("<th class='TableHead' align='left' style='font-weight:bold;' >MRD No</th>")
                 End If
                 sb.AppendLine("<th class='TableHead' align='left' style='font-weight:bold;' >Patient Name</th>")
@@ -98,7 +98,7 @@ Public Class MRD_chartinlist_Printpreview
                     sb.AppendLine("<td class='TableData'>" & HttpUtility.HtmlEncode(dr("pt_no").ToString) & "</td>")
                     ' This check must match the header check above, or the cells shift under the
                     ' wrong headings.
-                    If obj1.MrdNoRights = True Then
+                    If settings.MrdNoRights = True Then
                         sb.AppendLine("<td class='TableData'>" & HttpUtility.HtmlEncode(dr("PTC_MRDSERNO").ToString) & "</td>")
                     End If
                     sb.AppendLine("<td class='TableData'>" & HttpUtility.HtmlEncode(dr("ptName").ToString) & "</td>")
