@@ -109,13 +109,10 @@ Public Class MRD_chartinlist_Printpreview
                 sb.AppendLine("   </table>")
 
             End If
-            Dim stringWrite As StringWriter = New StringWriter()
-            Dim htmlWrite As HtmlTextWriter = New HtmlTextWriter(stringWrite)
             html = html.Replace("[Details]", sb.ToString)
             PrintAreaDiv.InnerHtml = html
         Catch ex As Exception
-            Dim gen1 As New GenFunction
-            gen1.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            gen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
 
     End Sub
